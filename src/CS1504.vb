@@ -41,7 +41,7 @@ Module CS1504
                     ReDim Data_Set(Read_CS1504 - 1)
                     For Record = 0 To Read_CS1504 - 1
                         Try
-                            Main.UpdateTextBox1("Downloading scanner. Item: " & Record & " of " & Read_CS1504.ToString)
+                            Main.UpdateTextBox1("Downloading scanner. Item: " & (Record + 1) & " of " & Read_CS1504.ToString)
                             Main.UpdateProgressBar(0, Read_CS1504)
                             ' Passing Data(0) ByRef hands the DLL the start of the array. The
                             ' limit of 100 matches the 100 bytes of Data(99).
@@ -402,7 +402,7 @@ Module CS1504
             BufPtr(0) = Int(Second(Now))
             BufPtr(1) = Int(Minute(Now))
             BufPtr(2) = Int(Hour(Now))
-            BufPtr(3) = Int(Day(Now))
+            BufPtr(3) = Int(DateAndTime.Day(Now))
             BufPtr(4) = Int(Month(Now))
             ' Only the last two digits of the year are kept, so a year ending in 07 is stored as
             ' 7.
