@@ -2,20 +2,14 @@
 ' DatabaseFunctions.vb calls, with ADO's documented enum values. The work goes to SQLite through Jet.vb.
 Namespace ADODB
     Public Enum CursorLocationEnum
-        adUseServer = 2
         adUseClient = 3
     End Enum
 
     Public Enum CursorTypeEnum
-        adOpenForwardOnly = 0
-        adOpenKeyset = 1
         adOpenDynamic = 2
-        adOpenStatic = 3
     End Enum
 
     Public Enum LockTypeEnum
-        adLockReadOnly = 1
-        adLockPessimistic = 2
         adLockOptimistic = 3
     End Enum
 
