@@ -87,18 +87,25 @@ Public Class MainWindowTests
             Dialog.Show()
             Dialog.txtFormat.Text = "scan_<deviceid>_"
             Dialog.ListView1.Items(3).Selected = True
-            GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Dialog.ListView1, {EventArgs.Empty})
+            Raise(Dialog.ListView1, "OnDoubleClick", EventArgs.Empty)
 
             Assert.Equal("scan_<deviceid>_<counter>", Dialog.txtFormat.Text)
             Assert.Equal("Sample: scan_123456_1.csv", Dialog.lblExample.Text)
             For Each Key As Char In "<>:?*|\/"""
                 Dim Press As New KeyPressEventArgs(Key)
-                GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Dialog.txtFormat, {Press})
+                Raise(Dialog.txtFormat, "OnKeyPress", Press)
                 Assert.True(Press.Handled, Key)
             Next
             Dim Allowed As New KeyPressEventArgs("a"c)
-            GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Dialog.txtFormat, {Allowed})
+            Raise(Dialog.txtFormat, "OnKeyPress", Allowed)
             Assert.False(Allowed.Handled)
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' Raises a control's event as a user's double-click or key press does.
+    ''' </summary>
+    Private Sub Raise(ByVal Target As Control, ByVal On_Event As String, ByVal Args As EventArgs)
+        GetType(Control).GetMethod(On_Event, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Target, {Args})
     End Sub
 End Class
