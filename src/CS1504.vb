@@ -10,6 +10,7 @@ Module CS1504
         ' The filler gives the ByRef string a buffer for csp2TimeStamp2Str to write into. An empty
         ' string would give it no room.
         Dim TS_Date As String = "11111111111111111111"  'just a junk filler
+        Dim Packet_Failed As Boolean = False
         ' Callers pass the 1-based COM number, but csp2Init takes the 0-based value (see
         ' CommPorts, where COM1 = 0).
         ComPort = ComPort - 1
@@ -56,9 +57,10 @@ Module CS1504
                                 Next
                                 Return_Value = csp2TimeStamp2Str(Data(CB_Size - 4), TS_Date, 24)
                                 If Return_Value <> 0 Then
-                                    ' Emptying the string makes Date.Parse throw below, so a
-                                    ' failed conversion ends up as "1/1/1900".
-                                    TS_Date = ""
+                                    ' The filler gives the next record its buffer back and, being no
+                                    ' date, makes Date.Parse throw below, so a failed conversion ends
+                                    ' up as "1/1/1900".
+                                    TS_Date = "11111111111111111111"
                                 End If
                                 Try
                                     ' The date is parsed and re-formatted with the current culture
@@ -67,9 +69,12 @@ Module CS1504
                                 Catch ex As Exception
                                     Data_Set(Record).Date_Time = "1/1/1900"
                                 End Try
+                            Else
+                                Packet_Failed = True
                             End If
                             Main.UpdateProgressBar(Record, Read_CS1504 - 1)
                         Catch ex As Exception
+                            Packet_Failed = True
                             ' Fields a failed packet left blank get placeholders, so every element
                             ' of Data_Set has a barcode and a date.
                             If Data_Set(Record).Barcode = "" Then Data_Set(Record).Barcode = "Error"
@@ -78,9 +83,9 @@ Module CS1504
                     Next
 
                     Main.UpdateProgressBar(75, 100)
-                    ' Clearing erases the scanner's stored records, so it runs only after every
-                    ' packet has been requested.
-                    If AppSettings.ClearData = True Then
+                    ' Clearing erases the scanner's stored records, so it runs only when every
+                    ' packet has been read.
+                    If AppSettings.ClearData = True And Not Packet_Failed Then
                         csp2ClearData()
                     End If
                     Main.UpdateProgressBar(85, 100)
@@ -394,19 +399,21 @@ Module CS1504
         Dim ReturnValue As Long
         ' The array holds seven bytes and only the first six are set, so the last one stays 0.
         Dim BufPtr(6) As Byte
+        ' One reading of the clock gives every field, so none of them is past a rollover.
+        Dim Clock As Date = Now
         Try
 
 
             SetClock = False
 
-            BufPtr(0) = Int(Second(Now))
-            BufPtr(1) = Int(Minute(Now))
-            BufPtr(2) = Int(Hour(Now))
-            BufPtr(3) = Int(DateAndTime.Day(Now))
-            BufPtr(4) = Int(Month(Now))
+            BufPtr(0) = Int(Second(Clock))
+            BufPtr(1) = Int(Minute(Clock))
+            BufPtr(2) = Int(Hour(Clock))
+            BufPtr(3) = Int(DateAndTime.Day(Clock))
+            BufPtr(4) = Int(Month(Clock))
             ' Only the last two digits of the year are kept, so a year ending in 07 is stored as
             ' 7.
-            BufPtr(5) = Int(Right(Year(Now), 2))
+            BufPtr(5) = Int(Right(Year(Clock), 2))
 
             ' Passing BufPtr(0) ByRef hands the DLL the start of the buffer in the order seconds,
             ' minutes, hours, day, month, year.

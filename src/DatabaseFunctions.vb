@@ -214,7 +214,7 @@ Module DatabaseFunctions
 
         Try
             Cmd = New ADODB.Recordset
-            If Main_Connection.State = 0 Then
+            If Main_Connection Is Nothing OrElse Main_Connection.State = 0 Then
                 Open_Connection()
             End If
             ' The state is checked twice, so a failed open gets exactly one retry.
@@ -256,10 +256,12 @@ Module DatabaseFunctions
                 DT.Rows.Add(dr)
                 Cmd.MoveNext()
             End While
+            Cmd.Close()
         Catch ex As Exception
-            ' On an error, the table is still returned and holds whatever columns and rows were
-            ' read before the failure.
+            ' On an error, Nothing is returned, so no caller takes what was read before the failure
+            ' for the whole table.
             Call ReportErrors("Database.vb", "Load Data Table", ex.Message & " SQL: " & SQL)
+            DT = Nothing
         Finally
         End Try
 
@@ -290,6 +292,14 @@ Module DatabaseFunctions
         If Replace_Table Then
             SQL = "Delete * from " & Data_Table.TableName
             Call Execute_SQL(SQL)
+            ' Every stored row is gone now, so every row not deleted in memory is inserted again.
+            DT = Data_Table.Copy
+            For Each Row As DataRow In DT.Rows
+                If Row.RowState <> DataRowState.Deleted Then
+                    Row.AcceptChanges()
+                    Row.SetAdded()
+                End If
+            Next
         End If
 
         If DT.Rows.Count > 0 Then
@@ -330,7 +340,7 @@ Module DatabaseFunctions
         Dim Process_OK As Boolean = False
         Dim Counter As Integer
         Dim SQL As String = ""
-        Dim Values As New System.Collections.Generic.List(Of String)
+        Dim Values As New System.Collections.Generic.List(Of Object)
 
         Try
             SQL = "Insert INTO " & DS.TableName
@@ -357,9 +367,9 @@ Module DatabaseFunctions
             For i1 = 0 To Counter
                 If DS.Columns(i1).ColumnName <> "ID" Then
                     SQL = SQL + "?"
-                    ' ToString turns DBNull into "", so null fields are inserted as empty text.
-                    ' Jet converts the text to each column's type.
-                    Values.Add(DS.Rows(Index)(i1).ToString)
+                    ' Null fields stay DBNull, so they are inserted as NULL. Jet converts the other
+                    ' values to each column's type.
+                    Values.Add(DS.Rows(Index)(i1))
                     If i1 <> Counter Then
                         SQL = SQL & ", "
                     End If
@@ -392,7 +402,7 @@ Module DatabaseFunctions
         End Try
 
     End Sub
-    Private Sub Execute_SQL_With_Values(ByVal SQL As String, ByVal Values As System.Collections.Generic.List(Of String))
+    Private Sub Execute_SQL_With_Values(ByVal SQL As String, ByVal Values As System.Collections.Generic.List(Of Object))
         Try
             If Main_Connection Is Nothing OrElse Main_Connection.State <> ADODB.ObjectStateEnum.adStateOpen Then
                 Call Open_Connection()
@@ -401,10 +411,10 @@ Module DatabaseFunctions
             Cmd.ActiveConnection = Main_Connection
             Cmd.CommandType = ADODB.CommandTypeEnum.adCmdText
             Cmd.CommandText = SQL
-            For Each Value As String In Values
+            For Each Value As Object In Values
                 ' Parameters are positional, so Values must be in the same order as the "?" marks.
-                ' Size is at least 1, so an empty string still gets a valid parameter length.
-                Cmd.Parameters.Append(Cmd.CreateParameter("", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, Math.Max(1, Value.Length), Value))
+                ' Size is at least 1, so an empty string or a null still gets a valid parameter length.
+                Cmd.Parameters.Append(Cmd.CreateParameter("", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, Math.Max(1, Value.ToString.Length), Value))
             Next
             Cmd.Execute()
 
@@ -420,7 +430,7 @@ Module DatabaseFunctions
 
         Try
 
-            SQL = "Delete " & DS.TableName & vbNewLine
+            SQL = "Delete from " & DS.TableName & vbNewLine
             SQL = SQL & "Where (" & vbNewLine
             ' A deleted row only exposes its Original version. Reading the current value of a
             ' Deleted row throws.
@@ -458,7 +468,7 @@ Module DatabaseFunctions
         Dim Process_OK As Boolean = False
         Dim Counter As Integer
         Dim SQL As String = ""
-        Dim Values As New System.Collections.Generic.List(Of String)
+        Dim Values As New System.Collections.Generic.List(Of Object)
         Try
 
             Counter = DS.Columns.Count - 1
@@ -470,7 +480,7 @@ Module DatabaseFunctions
                 If DS.Columns(i1).ColumnName <> "ID" Then
                     SQL = SQL & DS.Columns(i1).ColumnName + " = ?"
                     SQL = SQL + vbNewLine
-                    Values.Add(DS.Rows(Index)(i1).ToString)
+                    Values.Add(DS.Rows(Index)(i1))
 
                     ' The same rule as the insert applies here: ID must not be the last column, or
                     ' a stray ", " comes before Where.

@@ -3,7 +3,7 @@ Public Class FileFormat
     Private Sub ListView1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView1.DoubleClick
         If Me.ListView1.SelectedItems.Count > 0 Then
             Me.txtFormat.Text = Me.txtFormat.Text & Me.ListView1.SelectedItems(0).Text
-            Me.lblExample.Text = "Sample: " & Me.txtFormat.Text.Replace("<deviceid>", "123456").Replace("<date>", Format(Today(), "yyyyMMdd")).Replace("<time>", Format(Now(), "hhmmss")).Replace("<counter>", "1") & ".csv"
+            Me.lblExample.Text = "Sample: " & Me.txtFormat.Text.Replace("<deviceid>", "123456").Replace("<date>", Format(Today(), "yyyyMMdd")).Replace("<time>", Format(Now(), "HHmmss")).Replace("<counter>", "1") & ".csv"
             Me.txtFormat.Focus()
             ' The caret goes to the end so further typing follows the inserted placeholder.
             Me.txtFormat.SelectionStart = Me.txtFormat.Text.Length
@@ -20,7 +20,7 @@ Public Class FileFormat
             ' Only typed keys are checked. Because "<" and ">" are blocked, placeholders can be
             ' entered only by double-clicking the list.
             Case "*", "|", "\", "/", ":", """", "<", ">", "?"
-                Dim tooltip As New ToolTip
+                Static tooltip As New ToolTip
                 tooltip.IsBalloon = True
                 tooltip.Show("A file name can't contain any of the following characters: " & vbCrLf & "* | \ / : "" < > ?", Me.txtFormat, CInt(Me.txtFormat.Left + (Me.txtFormat.Width / 2)), -60, 3000)
                 e.Handled = True
@@ -29,7 +29,7 @@ Public Class FileFormat
     End Sub
 
     Private Sub txtFormat_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtFormat.TextChanged
-        Me.lblExample.Text = "Sample: " & Me.txtFormat.Text.Replace("<deviceid>", "123456").Replace("<date>", Format(Today(), "yyyyMMdd")).Replace("<time>", Format(Now(), "hhmmss")).Replace("<counter>", "1") & ".csv"
+        Me.lblExample.Text = "Sample: " & Me.txtFormat.Text.Replace("<deviceid>", "123456").Replace("<date>", Format(Today(), "yyyyMMdd")).Replace("<time>", Format(Now(), "HHmmss")).Replace("<counter>", "1") & ".csv"
 
     End Sub
 

@@ -14,8 +14,9 @@ Public Class Main
         Open_Connection()
         Dim Data_Table As DataTable = Load_Data_Table("Select * from tblData", "tblData")
         ' Load_Data_Table adds its rows as new ones. Accepting them lets Save_Data_Set tell the
-        ' rows edited or deleted in the grid from the rest.
-        Data_Table.AcceptChanges()
+        ' rows edited or deleted in the grid from the rest. When tblData could not be read, it gives
+        ' Nothing and the grid stays empty.
+        If Data_Table IsNot Nothing Then Data_Table.AcceptChanges()
         Me.DataGridView1.DataSource = Data_Table
     End Sub
 
@@ -37,7 +38,7 @@ Public Class Main
         ' Read_CS1504 shows its own status when it returns 0 items.
         If Read_CS1504(Data_Set, Get_CS1504_Port()) = 0 Then Exit Sub
 
-        Dim File_Name As String = AppSettings.FileNameFormat.Replace("<deviceid>", AppSettings.CurrentDeviceID).Replace("<date>", Format(Today(), "yyyyMMdd")).Replace("<time>", Format(Now(), "hhmmss")).Replace("<counter>", AppSettings.SyncCounter.ToString) & ".csv"
+        Dim File_Name As String = AppSettings.FileNameFormat.Replace("<deviceid>", AppSettings.CurrentDeviceID).Replace("<date>", Format(Today(), "yyyyMMdd")).Replace("<time>", Format(Now(), "HHmmss")).Replace("<counter>", AppSettings.SyncCounter.ToString) & ".csv"
         Using Writer As New System.IO.StreamWriter(MyDataFolder & "\" & File_Name)
             For Each Item As OPN2001.Scanner_Data_Set In Data_Set
                 Row = Data_Table.NewRow

@@ -113,6 +113,11 @@ Namespace ADODB
             End Get
         End Property
 
+        Public Sub Close()
+            Rows.Clear()
+            Fields.Clear()
+        End Sub
+
         Public Sub MoveNext()
             Position = Position + 1
             If EOF Then Exit Sub

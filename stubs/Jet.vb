@@ -21,11 +21,11 @@ Friend Module Jet
     End Function
 
     ''' <summary>
-    ''' Turns Jet's "Delete * from T", "Delete T Where …" and "Select top N … " into SQLite's words,
-    ''' and binds the values to the "?" marks in order.
+    ''' Turns Jet's "Delete * from T" and "Select top N … " into SQLite's words, and binds the values
+    ''' to the "?" marks in order. Like Jet, it refuses a Delete with no "from".
     ''' </summary>
     Public Function Command(ByVal Connection As SqliteConnection, ByVal SQL As String, ByVal Values As IEnumerable(Of Object)) As SqliteCommand
-        SQL = Regex.Replace(SQL, "^\s*Delete\s+(\*\s+)?(from\s+)?", "Delete from ", RegexOptions.IgnoreCase)
+        SQL = Regex.Replace(SQL, "^\s*Delete\s+\*\s+from\s+", "Delete from ", RegexOptions.IgnoreCase)
         SQL = Regex.Replace(SQL, "^\s*Select\s+top\s+(\d+)\s+(.*)$", "Select $2 limit $1", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
         Command = New SqliteCommand(SQL, Connection)
         If Values IsNot Nothing Then

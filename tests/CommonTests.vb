@@ -6,7 +6,7 @@ Public Class CommonTests
         Fresh()
         Open_Connection()
 
-        Load_Data_Table("Select * from tblMissing", "tblMissing")
+        Assert.Null(Load_Data_Table("Select * from tblMissing", "tblMissing"))
         Load_Data_Table("Select * from tblMissing", "tblMissing")
 
         Dim Log = File.ReadAllText(Path.Combine(MyDataFolder, "Errors.log"))

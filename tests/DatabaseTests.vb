@@ -11,6 +11,11 @@ Public Class DatabaseTests
         Assert.True(File.Exists(Path.Combine(MyDataFolder, "Data.mdb")))
         Assert.Equal({"ID", "Barcode", "Qty", "Date_Time", "DeviceID"}, Table.Columns.Cast(Of DataColumn).Select(Function(Column) Column.ColumnName))
         Assert.Equal({"1", "2"}, Table.Rows.Cast(Of DataRow).Select(Function(Row) Row("ID")))
+
+        ' A save with nothing to save closes the connection; the next load opens it again.
+        Table.AcceptChanges()
+        Save_Data_Set(Table, False, False)
+        Assert.Equal(2, Load_Data_Table("Select * from tblData", "tblData").Rows.Count)
     End Sub
 
     <Fact>
@@ -31,6 +36,13 @@ Public Class DatabaseTests
 
         Assert.Equal({"old||"}, Stored())
         Assert.Equal(5, Load_Data_Table("Select * from tblData", "tblData").Columns.Count)
+
+        ' Saving the row's barcode keeps its Qty null.
+        Dim Table = Load_Data_Table("Select * from tblData", "tblData")
+        Table.AcceptChanges()
+        Table.Rows(0)("Barcode") = "older"
+        Save_Data_Set(Table, False, False)
+        Assert.Equal({"older||"}, Stored())
     End Sub
 
     <Fact>
@@ -48,6 +60,12 @@ Public Class DatabaseTests
 
         Save_Data_Set(Table, False, True)
         Assert.Equal({"new|1|dev", "numbered|1|dev"}, Stored())
+
+        Table = Load_Data_Table("Select * from tblData", "tblData")
+        Table.AcceptChanges()
+        Table.Rows(0)("Qty") = "4"
+        Save_Data_Set(Table, False, True)
+        Assert.Equal({"new|4|dev", "numbered|1|dev"}, Stored())
     End Sub
 
     <Fact>

@@ -22,6 +22,12 @@ Public Class ScannerTests
         Assert.Equal("00A1B2C3", AppSettings.CurrentDeviceID)
         Assert.Contains("clock=" & Format(Now, "yyyy-MM-dd"), File.ReadAllText(Scanner_File))
         Assert.Equal(3, Read_CS1504(Items, 3))
+
+        ' A barcode stored with no scan time can't be read as a packet, so nothing is cleared.
+        File.AppendAllText(Scanner_File, "5000000000000" & vbLf)
+        AppSettings.ClearData = True
+        Assert.Equal(4, Read_CS1504(Items, 3))
+        Assert.Contains("4006381333931", File.ReadAllText(Scanner_File))
     End Sub
 
     <Fact>
