@@ -17,7 +17,7 @@ Module CS1504
         Return_Value = -1
         Try
             Return_Value = csp2Init(ComPort)
-            If Return_Value = 0 Then
+            If Return_Value = STATUS_OK Then
                 'This will retrieve the size of the data
                 Return_Value = csp2ReadData()
                 ' Zero records and negative error codes are both treated as "no data". The
@@ -56,7 +56,7 @@ Module CS1504
                                     Data_Set(Record).Barcode = Data_Set(Record).Barcode & Chr(Data(Count))
                                 Next
                                 Return_Value = csp2TimeStamp2Str(Data(CB_Size - 4), TS_Date, 24)
-                                If Return_Value <> 0 Then
+                                If Return_Value <> STATUS_OK Then
                                     ' The filler gives the next record its buffer back and, being no
                                     ' date, makes Date.Parse throw below, so a failed conversion ends
                                     ' up as "1/1/1900".
@@ -96,7 +96,7 @@ Module CS1504
                     csp2Restore()
                     ' ComPort was decremented above, so adding 1 gives Opticon.csp2.Init the
                     ' caller's original port number.
-                    If Opticon.csp2.Init(ComPort + 1) = 0 Then
+                    If Opticon.csp2.Init(ComPort + 1) = STATUS_OK Then
                         Opticon.csp2.GetDeviceId(AppSettings.CurrentDeviceID)
                     End If
                     Opticon.csp2.Restore()
@@ -297,7 +297,7 @@ Module CS1504
 
 
     ''' <summary>
-    ''' csp2 calls return STATUS_OK (0) on success. This module tests only for 0.
+    ''' csp2 calls return STATUS_OK (0) on success.
     ''' </summary>
     Public Const STATUS_OK As Integer = 0
     Public Const COMMUNICATIONS_ERROR As Integer = -1
@@ -350,17 +350,16 @@ Module CS1504
     Public Function Get_CS1504_Port() As Long
         'Returns the com port for the CS1504
         Dim CSP2_Port As Long = 0
-        Dim Counter As Long = 0
+        Dim Return_Value As Long = 0
         Try
             ' Ports are tried from COM16 down, so the highest-numbered port that opens is returned
             ' as a 1-based number.
             For CSP2_Port = 16 To 1 Step -1
-                Counter = csp2Init(CSP2_Port - 1)
-                If Counter = 0 Then
+                Return_Value = csp2Init(CSP2_Port - 1)
+                If Return_Value = STATUS_OK Then
                     ' The probe closes the port again so a later csp2Init can open it.
                     csp2Restore()
-                    Counter = CSP2_Port
-                    Return Counter
+                    Return CSP2_Port
                 End If
             Next
         Catch ex As Exception
@@ -368,17 +367,17 @@ Module CS1504
         End Try
         ' If no port opens, this returns csp2Init's non-zero result for COM1 rather than a port
         ' number.
-        Return Counter
+        Return Return_Value
     End Function
     ''' <summary>
     ''' Opens and closes the port only to report whether it could be opened. ComPort is 1-based.
     ''' </summary>
     Public Function InitializeCS1504(ByVal ComPort As Integer) As String
         Dim Value As Integer = 0
-        Dim ReturnValue As Object
+        Dim ReturnValue As String
         Try
             Value = csp2Init(ComPort - 1)
-            If Value = 0 Then
+            If Value = STATUS_OK Then
                 ReturnValue = "Using CS1504 settings on COM Port " & ComPort.ToString
             Else
                 ReturnValue = "Unable to open port " & ComPort.ToString
@@ -406,11 +405,11 @@ Module CS1504
 
             SetClock = False
 
-            BufPtr(0) = Int(Second(Clock))
-            BufPtr(1) = Int(Minute(Clock))
-            BufPtr(2) = Int(Hour(Clock))
-            BufPtr(3) = Int(DateAndTime.Day(Clock))
-            BufPtr(4) = Int(Month(Clock))
+            BufPtr(0) = Second(Clock)
+            BufPtr(1) = Minute(Clock)
+            BufPtr(2) = Hour(Clock)
+            BufPtr(3) = DateAndTime.Day(Clock)
+            BufPtr(4) = Month(Clock)
             ' Only the last two digits of the year are kept, so a year ending in 07 is stored as
             ' 7.
             BufPtr(5) = Int(Right(Year(Clock), 2))
@@ -418,7 +417,7 @@ Module CS1504
             ' Passing BufPtr(0) ByRef hands the DLL the start of the buffer in the order seconds,
             ' minutes, hours, day, month, year.
             ReturnValue = csp2SetTime(BufPtr(0))
-            If ReturnValue = 0 Then
+            If ReturnValue = STATUS_OK Then
                 SetClock = True
             Else
                 SetClock = False
