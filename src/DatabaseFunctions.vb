@@ -87,31 +87,31 @@ Module DatabaseFunctions
 
 
             If strColumns <> "" Then
-                Dim myConnection As New System.Data.OleDb.OleDbCommand
+                Dim myCommand As New System.Data.OleDb.OleDbCommand
 
-                myConnection.Connection = New System.Data.OleDb.OleDbConnection(MyConnString)
-                myConnection.Connection.Open()
+                myCommand.Connection = New System.Data.OleDb.OleDbConnection(MyConnString)
+                myCommand.Connection.Open()
 
                 If (strColumns.Contains("Barcode")) Then
-                    myConnection.CommandText = "ALTER TABLE tblData ADD COLUMN Barcode TEXT(50)"
-                    myConnection.ExecuteNonQuery()
+                    myCommand.CommandText = "ALTER TABLE tblData ADD COLUMN Barcode TEXT(50)"
+                    myCommand.ExecuteNonQuery()
                 End If
 
                 If (strColumns.Contains("Qty")) Then
-                    myConnection.CommandText = "ALTER TABLE tblData ADD COLUMN Qty INTEGER"
-                    myConnection.ExecuteNonQuery()
+                    myCommand.CommandText = "ALTER TABLE tblData ADD COLUMN Qty INTEGER"
+                    myCommand.ExecuteNonQuery()
                 End If
                 If (strColumns.Contains("Date_Time")) Then
-                    myConnection.CommandText = "ALTER TABLE tblData ADD COLUMN Date_Time TEXT(50)"
-                    myConnection.ExecuteNonQuery()
+                    myCommand.CommandText = "ALTER TABLE tblData ADD COLUMN Date_Time TEXT(50)"
+                    myCommand.ExecuteNonQuery()
                 End If
                 If (strColumns.Contains("DeviceID")) Then
-                    myConnection.CommandText = "ALTER TABLE tblData ADD COLUMN DeviceID TEXT(50)"
-                    myConnection.ExecuteNonQuery()
+                    myCommand.CommandText = "ALTER TABLE tblData ADD COLUMN DeviceID TEXT(50)"
+                    myCommand.ExecuteNonQuery()
                 End If
 
-                myConnection.Connection.Close()
-                myConnection.Dispose()
+                myCommand.Connection.Close()
+                myCommand.Dispose()
             End If
 
             Column_List = Nothing
@@ -124,17 +124,12 @@ Module DatabaseFunctions
     Public Sub CreateDB(ByVal mypath As String)
         Try
             Dim cat As ADOX.Catalog = New ADOX.Catalog
-            Dim cn As ADODB.Connection
             Dim tbl As ADOX.Table
             Dim s As String
-            Dim key As ADOX.Key
             Dim c As ADODB.Connection
-            Dim SQL As String = ""
 
             'Create Table with Auto Number Primary key
-            cn = New ADODB.Connection
             tbl = New ADOX.Table
-            key = New ADOX.Key
 
             c = New ADODB.Connection
 
@@ -203,60 +198,57 @@ Module DatabaseFunctions
     End Sub
     Public Function Load_Data_Table(ByVal SQL As String, ByVal Table_Name As String) As DataTable
 
-        Dim Cmd As ADODB.Recordset
+        Dim Records As ADODB.Recordset
         Dim i1 As Integer
-        Dim DS As DataColumn
+        Dim Column As DataColumn
         Dim dr As DataRow
         Dim DT As New DataTable
 
-        Dim RecordsAffected As Integer = 0
-
 
         Try
-            Cmd = New ADODB.Recordset
-            If Main_Connection Is Nothing OrElse Main_Connection.State = 0 Then
+            Records = New ADODB.Recordset
+            If Main_Connection Is Nothing OrElse Main_Connection.State = ADODB.ObjectStateEnum.adStateClosed Then
                 Open_Connection()
             End If
             ' The state is checked twice, so a failed open gets exactly one retry.
-            If Main_Connection.State = 0 Then
+            If Main_Connection.State = ADODB.ObjectStateEnum.adStateClosed Then
                 Open_Connection()
             End If
-            Cmd.ActiveConnection = Main_Connection
-            Cmd.CursorType = ADODB.CursorTypeEnum.adOpenDynamic
-            Cmd.LockType = ADODB.LockTypeEnum.adLockOptimistic
-            ' -1 is the "unspecified" value for both arguments, so the CursorType and LockType set
-            ' above are used.
-            Cmd.Open(SQL, , -1, -1)
+            Records.ActiveConnection = Main_Connection
+            Records.CursorType = ADODB.CursorTypeEnum.adOpenDynamic
+            Records.LockType = ADODB.LockTypeEnum.adLockOptimistic
+            ' Unspecified cursor and lock types leave the CursorType and LockType set above in use.
+            Records.Open(SQL, , ADODB.CursorTypeEnum.adOpenUnspecified, ADODB.LockTypeEnum.adLockUnspecified)
             DT.TableName = Table_Name
-            For i1 = 0 To Cmd.Fields.Count - 1
-                DS = New System.Data.DataColumn
-                DS.ColumnName = Cmd.Fields(i1).Name
+            For i1 = 0 To Records.Fields.Count - 1
+                Column = New System.Data.DataColumn
+                Column.ColumnName = Records.Fields(i1).Name
                 ' Only Boolean and Double keep their type. Every other field becomes a String,
                 ' including ID, Qty and dates, so callers compare these as text.
-                Select Case Cmd.Fields(i1).Type
+                Select Case Records.Fields(i1).Type
                     Case ADODB.DataTypeEnum.adBoolean
-                        DS.DataType = System.Type.GetType("System.Boolean")
+                        Column.DataType = System.Type.GetType("System.Boolean")
                     Case ADODB.DataTypeEnum.adDouble
-                        DS.DataType = System.Type.GetType("System.Double")
+                        Column.DataType = System.Type.GetType("System.Double")
                     Case ADODB.DataTypeEnum.adCurrency, ADODB.DataTypeEnum.adBSTR, ADODB.DataTypeEnum.adIDispatch, ADODB.DataTypeEnum.adError
-                        DS.DataType = System.Type.GetType("System.String")
+                        Column.DataType = System.Type.GetType("System.String")
                     Case Else
-                        DS.DataType = System.Type.GetType("System.String")
+                        Column.DataType = System.Type.GetType("System.String")
                 End Select
-                DT.Columns.Add(DS)
+                DT.Columns.Add(Column)
             Next
-            While Not Cmd.EOF
+            While Not Records.EOF
                 dr = DT.NewRow
-                For i1 = 0 To Cmd.Fields.Count - 1
+                For i1 = 0 To Records.Fields.Count - 1
                     ' Null fields are left as DBNull in the row rather than turned into "".
-                    If Not IsDBNull(Cmd.Fields(i1).Value) Then
-                        dr(i1) = Cmd.Fields(i1).Value.ToString
+                    If Not IsDBNull(Records.Fields(i1).Value) Then
+                        dr(i1) = Records.Fields(i1).Value.ToString
                     End If
                 Next
                 DT.Rows.Add(dr)
-                Cmd.MoveNext()
+                Records.MoveNext()
             End While
-            Cmd.Close()
+            Records.Close()
         Catch ex As Exception
             ' On an error, Nothing is returned, so no caller takes what was read before the failure
             ' for the whole table.
@@ -337,8 +329,7 @@ Module DatabaseFunctions
     ''' </summary>
     Public Sub Add_Data_To_Table(ByVal DS As DataTable, ByVal Index As Integer)
         Dim i1 As Integer
-        Dim Process_OK As Boolean = False
-        Dim Counter As Integer
+        Dim Last_Column As Integer
         Dim SQL As String = ""
         Dim Values As New System.Collections.Generic.List(Of Object)
 
@@ -346,14 +337,14 @@ Module DatabaseFunctions
             SQL = "Insert INTO " & DS.TableName
             SQL = SQL & " ("
 
-            Counter = DS.Columns.Count - 1
+            Last_Column = DS.Columns.Count - 1
 
-            For i1 = 0 To Counter
+            For i1 = 0 To Last_Column
                 If DS.Columns(i1).ColumnName <> "ID" Then
                     SQL = SQL & DS.Columns(i1).ColumnName
                     ' The separator depends on i1 not being the last index, so the ID column must
                     ' not be last, or a trailing ", " is produced.
-                    If i1 <> Counter Then
+                    If i1 <> Last_Column Then
                         SQL = SQL & ", "
                     End If
                 End If
@@ -364,13 +355,13 @@ Module DatabaseFunctions
             SQL = SQL & "Values ("
 
 
-            For i1 = 0 To Counter
+            For i1 = 0 To Last_Column
                 If DS.Columns(i1).ColumnName <> "ID" Then
                     SQL = SQL + "?"
                     ' Null fields stay DBNull, so they are inserted as NULL. Jet converts the other
                     ' values to each column's type.
                     Values.Add(DS.Rows(Index)(i1))
-                    If i1 <> Counter Then
+                    If i1 <> Last_Column Then
                         SQL = SQL & ", "
                     End If
                 End If
@@ -425,7 +416,6 @@ Module DatabaseFunctions
 
     End Sub
     Public Sub Delete_Data_From_Table(ByVal DS As DataTable, ByVal Index As Integer)
-        Dim Process_OK As Boolean = False
         Dim SQL As String = ""
 
         Try
@@ -465,18 +455,17 @@ Module DatabaseFunctions
     ''' </summary>
     Public Sub Update_Data_In_Table(ByVal DS As DataTable, ByVal Index As Integer)
         Dim i1 As Integer
-        Dim Process_OK As Boolean = False
-        Dim Counter As Integer
+        Dim Last_Column As Integer
         Dim SQL As String = ""
         Dim Values As New System.Collections.Generic.List(Of Object)
         Try
 
-            Counter = DS.Columns.Count - 1
+            Last_Column = DS.Columns.Count - 1
 
             SQL = "Update " & DS.TableName & vbNewLine
             SQL = SQL & "Set "
 
-            For i1 = 0 To Counter
+            For i1 = 0 To Last_Column
                 If DS.Columns(i1).ColumnName <> "ID" Then
                     SQL = SQL & DS.Columns(i1).ColumnName + " = ?"
                     SQL = SQL + vbNewLine
@@ -484,7 +473,7 @@ Module DatabaseFunctions
 
                     ' The same rule as the insert applies here: ID must not be the last column, or
                     ' a stray ", " comes before Where.
-                    If i1 <> Counter Then
+                    If i1 <> Last_Column Then
                         SQL = SQL & ", "
                     End If
                 End If

@@ -6,10 +6,12 @@ Namespace ADODB
     End Enum
 
     Public Enum CursorTypeEnum
+        adOpenUnspecified = -1
         adOpenDynamic = 2
     End Enum
 
     Public Enum LockTypeEnum
+        adLockUnspecified = -1
         adLockOptimistic = 3
     End Enum
 
@@ -84,7 +86,7 @@ Namespace ADODB
         Private ReadOnly Rows As New System.Collections.Generic.List(Of Object())
         Private Position As Integer
 
-        Public Sub Open(ByVal Source As String, Optional ByVal Connection As Object = Nothing, Optional ByVal Cursor_Type As Integer = -1, Optional ByVal Lock_Type As Integer = -1)
+        Public Sub Open(ByVal Source As String, Optional ByVal Connection As Object = Nothing, Optional ByVal Cursor_Type As CursorTypeEnum = CursorTypeEnum.adOpenUnspecified, Optional ByVal Lock_Type As LockTypeEnum = LockTypeEnum.adLockUnspecified)
             Using Reader As System.Data.IDataReader = Jet.Command(ActiveConnection.Sqlite, Source, Nothing).ExecuteReader()
                 For i1 As Integer = 0 To Reader.FieldCount - 1
                     Fields.Add(New Field With {.Name = Reader.GetName(i1), .Type = Field_Type(Reader.GetDataTypeName(i1))})
